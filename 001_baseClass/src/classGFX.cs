@@ -1,5 +1,6 @@
 using System;
 using System.Drawing;
+using System.IO;
 using Microsoft.VisualBasic;
 using Microsoft.VisualBasic.CompilerServices;
 
@@ -93,5 +94,83 @@ public class classGFX
         }
 
         return retObject;
+    }
+
+    /// <summary>
+    /// An independent copy of the same size and pixels, so the original can be changed or
+    /// disposed.
+    /// </summary>
+    public Bitmap CopyImage(Bitmap pImage)
+    {
+        return new Bitmap(pImage);
+    }
+
+    /// <summary>
+    /// The generic cover: the picture at sImageFile with the album and the artist written on it.
+    /// The file is read through a stream, since Mono opens no image by a path holding "\".
+    /// </summary>
+    public Bitmap AddTextToImageFile(string sImageFile, string sAlbum, string sArtist)
+    {
+        Bitmap bmpCover = LoadImageFile(sImageFile);
+        using (Graphics g = Graphics.FromImage(bmpCover))
+        {
+            DrawCoverText(g, bmpCover.Size, Brushes.Black, sAlbum, sArtist);
+        }
+        return bmpCover;
+    }
+
+    /// <summary>
+    /// Text covers in three styles: 0 on sFolder's cd.jpg, 1 white on black, 2 yellow on dark red.
+    /// Each shows the title, the album and the artist.
+    /// </summary>
+    public Bitmap AddTextToImageFile2(string sFolder, int iStyle, string sTitle, string sAlbum, string sArtist)
+    {
+        Bitmap bmpCover;
+        Brush textBrush;
+        if (iStyle == 0)
+        {
+            bmpCover = LoadImageFile(sFolder + "cd.jpg");
+            textBrush = Brushes.Black;
+        }
+        else
+        {
+            bmpCover = new Bitmap(350, 350);
+            using (Graphics gBack = Graphics.FromImage(bmpCover))
+            {
+                gBack.Clear(iStyle == 1 ? Color.Black : Color.DarkRed);
+            }
+            textBrush = iStyle == 1 ? Brushes.White : Brushes.Yellow;
+        }
+        using (Graphics g = Graphics.FromImage(bmpCover))
+        {
+            DrawCoverText(g, bmpCover.Size, textBrush, sAlbum, sArtist, sTitle);
+        }
+        return bmpCover;
+    }
+
+    private static Bitmap LoadImageFile(string sImageFile)
+    {
+        using (FileStream fs = File.OpenRead(sImageFile))
+        using (Image img = Image.FromStream(fs))
+        {
+            return new Bitmap(img);
+        }
+    }
+
+    /// <summary>
+    /// Writes each line centred in its own band down the picture, the first one largest.
+    /// </summary>
+    private static void DrawCoverText(Graphics g, Size size, Brush textBrush, params string[] sLines)
+    {
+        StringFormat format = new StringFormat { Alignment = StringAlignment.Center, LineAlignment = StringAlignment.Center };
+        float bandHeight = size.Height / (float)(sLines.Length + 1);
+        for (int i = 0; i < sLines.Length; i++)
+        {
+            using (Font font = new Font(FontFamily.GenericSansSerif, bandHeight / (i == 0 ? 4f : 6f), FontStyle.Bold, GraphicsUnit.Pixel))
+            {
+                RectangleF band = new RectangleF(0, bandHeight * (i + 0.5f), size.Width, bandHeight);
+                g.DrawString(sLines[i] ?? "", font, textBrush, band, format);
+            }
+        }
     }
 }
