@@ -141,7 +141,7 @@ Public Class classCovers
 
         ' ImageLocation is set in its own Try so a failure returns False before Load is attempted.
         Try
-            frmMain.PictureBox1.ImageLocation = sImage
+            frmMain.PictureBox1.ImageLocation = Replace(sImage, "\", "/")
         Catch ex As Exception
             LogError("AddImageTo1", 0, ex.Message)
             Return False
@@ -176,7 +176,7 @@ Public Class classCovers
     Private Function AddImageTo2(ByVal sImage As String, Optional ByVal fromWhere As String = "") As Boolean
 
         Try
-            frmMain.PictureBox2.ImageLocation = sImage
+            frmMain.PictureBox2.ImageLocation = Replace(sImage, "\", "/")
         Catch ex As Exception
             LogError("AddImageTo2", 0, ex.Message)
             Return False
@@ -198,7 +198,7 @@ Public Class classCovers
     'Loads an image into box 3
     Private Function AddImageTo3(ByVal sImage As String, Optional ByVal fromWhere As String = "") As Boolean
         Try
-            frmMain.PictureBox3.ImageLocation = sImage
+            frmMain.PictureBox3.ImageLocation = Replace(sImage, "\", "/")
         Catch ex As Exception
             LogError("AddImageTo3", 0, ex.Message)
             Return False

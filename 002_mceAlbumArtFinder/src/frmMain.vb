@@ -755,7 +755,12 @@ Public Class frmMain
             Case Keys.F1, Keys.D0
                 frmHelp.Show()
 
-            Case Keys.D1
+            Case Keys.F10
+                ' Toggles between manual (1) and auto (2) cover adding.
+                If iAutomationLevel = 1 Then iAutomationLevel = 2 Else iAutomationLevel = 1
+                lblAuto.Visible = (iAutomationLevel = 2)
+
+            Case Keys.D1, Keys.F12
                 ' Halts online search, then fills all three boxes with generated text covers in
                 ' styles 0, 1 and 2.
                 bHaltNet = True
@@ -808,6 +813,14 @@ Public Class frmMain
         Return MyBase.ProcessCmdKey(msg, keyData)
 
     End Function
+
+    ''' <summary>
+    ''' Inside DoEvents Mono hands a key only to KeyDown, never to ProcessCmdKey, so it is passed on
+    ''' there. Windows calls ProcessCmdKey itself.
+    ''' </summary>
+    Private Sub frmMain_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then ProcessCmdKey(New Message, e.KeyData)
+    End Sub
 
 #End Region
     ''' <summary>
