@@ -232,9 +232,9 @@ Partial Class frmMain
         Me.lblAuto.BackColor = System.Drawing.Color.Transparent
         Me.lblAuto.Font = New System.Drawing.Font("Microsoft Sans Serif", 24.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lblAuto.ForeColor = System.Drawing.SystemColors.ActiveCaption
-        Me.lblAuto.Location = New System.Drawing.Point(1225, 650)
+        Me.lblAuto.Location = New System.Drawing.Point(1124, 642)
         Me.lblAuto.Name = "lblAuto"
-        Me.lblAuto.Size = New System.Drawing.Size(99, 32)
+        Me.lblAuto.Size = New System.Drawing.Size(200, 40)
         Me.lblAuto.TabIndex = 105
         Me.lblAuto.Text = "Auto mode"
         Me.lblAuto.TextAlign = System.Drawing.ContentAlignment.MiddleRight

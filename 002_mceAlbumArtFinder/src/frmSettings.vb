@@ -18,7 +18,9 @@ Public Class frmSettings
         _AV.FolderJpgs = chkFolderJpgs.Checked
         _AV.OKToStart = True
         Me.Close()
-        ' Mono gives the main window no keyboard focus by itself while its Load still runs.
+        ' While the main window's Load runs, which is the whole run, Mono has neither maximized it
+        ' nor given it the keyboard focus.
+        frmMain.Bounds = Screen.PrimaryScreen.WorkingArea
         frmMain.Activate()
         frmMain.Focus()
     End Sub
