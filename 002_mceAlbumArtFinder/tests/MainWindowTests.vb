@@ -130,7 +130,7 @@ Public Class MainWindowTests
         PressKey(Keys.F1)
         Dim fHelp As frmHelp = Global.mceAlbumArtFinder.My.MyProject.Forms.frmHelp
         Assert.True(fHelp.Visible)
-        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(fHelp, {New KeyEventArgs(Keys.A)})
+        PressKey(Keys.A, fHelp)
         Assert.False(fHelp.Visible)
     End Sub
 End Class

@@ -63,9 +63,10 @@ Friend Module TestFiles
     End Property
 
     ''' <summary>
-    ''' Presses a key on the main window as Mono delivers it inside DoEvents: to KeyDown.
+    ''' Presses a key on a window, the main one unless another is given, as Mono delivers it inside
+    ''' DoEvents: to KeyDown.
     ''' </summary>
-    Sub PressKey(ByVal kKey As Keys)
-        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(MainForm, {New KeyEventArgs(kKey)})
+    Sub PressKey(ByVal kKey As Keys, Optional ByVal fWindow As Form = Nothing)
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(If(fWindow, MainForm), {New KeyEventArgs(kKey)})
     End Sub
 End Module
