@@ -3,6 +3,9 @@ Public Class frmHelp
     Private Sub frmHelp_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         ' Any key closes the help screen; KeyPreview sends every key to the form first.
         Me.Close()
+        ' Mono hands activation back to no window, so the main window's keys would stop here.
+        frmMain.Activate()
+        frmMain.Focus()
     End Sub
 
     Private Sub frmHelp_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load

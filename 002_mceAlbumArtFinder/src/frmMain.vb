@@ -754,6 +754,8 @@ Public Class frmMain
         Select Case keyData
             Case Keys.F1, Keys.D0
                 frmHelp.Show()
+                ' Mono neither activates nor draws a window shown here until it is activated.
+                frmHelp.Activate()
 
             Case Keys.F10
                 ' Toggles between manual (1) and auto (2) cover adding.

@@ -130,6 +130,13 @@ Public Class MainWindowTests
         PressKey(Keys.F1)
         Dim fHelp As frmHelp = Global.mceAlbumArtFinder.My.MyProject.Forms.frmHelp
         Assert.True(fHelp.Visible)
+        ' Mono learns the active window from the window manager, a moment later.
+        For i As Integer = 1 To 40
+            If Form.ActiveForm Is fHelp Then Exit For
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        Next
+        Assert.Same(fHelp, Form.ActiveForm)
         PressKey(Keys.A, fHelp)
         Assert.False(fHelp.Visible)
     End Sub
