@@ -34,9 +34,8 @@ public class baseAutoConvert
         }
         // The filename is wrapped in quotes so a path with spaces arrives as one argument.
         fo.RunAndWait(sProg, "\"" + sFilename + "\"");
+        funcResult = true;
 
-        // Still default (false) when the converter ran, so callers cannot tell success from a
-        // missing converter by this value.
         return funcResult;
     }
 }

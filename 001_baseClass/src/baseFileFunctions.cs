@@ -119,10 +119,10 @@ public class baseFileFunctions
         sProcess.StartInfo = StartInfo;
         sProcess.Start();
         sProcess.WaitForExit();
+        sProcess.Dispose();
     }
     /// <summary>
-    /// Returns a boxed bool. The file is always marked Hidden as well, whatever bReadOnly is; the
-    /// read-only flag is set first, then Hidden is added to the attributes.
+    /// Returns a boxed bool. Sets or clears the read-only flag and leaves the other attributes.
     /// </summary>
     public object baseSetAttributes(string sFilename, bool bReadOnly = false)
     {
@@ -140,7 +140,6 @@ public class baseFileFunctions
                 info.IsReadOnly = false;
             }
 
-            info.Attributes |= FileAttributes.Hidden;
             functionReturnValue = true;
         }
 

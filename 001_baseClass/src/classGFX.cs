@@ -63,13 +63,14 @@ public class classGFX
             }
         }
 
-        // The Graphics and the brush are not disposed here; the caller owns the returned bitmap
-        // and the input image.
+        // The caller owns the returned bitmap and the input image.
         Bitmap bmpNewImage = new Bitmap(newWidth, newHeight);
         newGraphics = Graphics.FromImage(bmpNewImage);
         SolidBrush whiteBrush = new SolidBrush(Color.White);
         newGraphics.FillRectangle(whiteBrush, 0, 0, bmpNewImage.Width, bmpNewImage.Height);
         newGraphics.DrawImage(imgToResize, 0, 0, bmpNewImage.Width, bmpNewImage.Height);
+        newGraphics.Dispose();
+        whiteBrush.Dispose();
         try
         {
             retObject = bmpNewImage;

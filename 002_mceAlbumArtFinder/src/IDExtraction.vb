@@ -101,6 +101,8 @@ Public Class IDExtraction
     Public Function WriteTags(ByVal sFilename As String, ByVal Tags As classIDv3, ByVal pic As Bitmap) As Boolean
         'verify we are always going to write tags from the options menu
         If _AV.WriteTags = False Then Return True
+        ' An empty box gives no picture, and the file is left as it was.
+        If pic Is Nothing Then Return False
         Dim tFile As New baseClass.baseFileFunctions
         Dim tGfx As New baseClass.classGFX
         Dim tGraphic As Bitmap
@@ -122,7 +124,7 @@ Public Class IDExtraction
         Tags.ID3v2Tag_Title = tID.ID3v2Tag.Title
         If tID.ID3v2Tag.TrackCount.HasValue = True Then Tags.ID3v2Tag_TrackCount = tID.ID3v2Tag.TrackCount
         If tID.ID3v2Tag.TrackNum.HasValue = True Then Tags.ID3v2Tag_TrackNum = tID.ID3v2Tag.TrackNum
-        If Tags.ID3v2Tag_Year <> 0 Then Tags.ID3v2Tag_Year = tID.ID3v2Tag.Year
+        If tID.ID3v2Tag.Year <> 0 Then Tags.ID3v2Tag_Year = tID.ID3v2Tag.Year
         'clear tags
         tID.ID3v2Tag.Clear()
         'rebuild
@@ -144,8 +146,9 @@ Public Class IDExtraction
         If Tags.ID3v2Tag_Year <> 0 Then tID.ID3v2Tag.Year = Tags.ID3v2Tag_Year
 
         ' Works on a copy, resized to 350 by 350, so the caller's bitmap is not the one resized.
-        tGraphic = tGfx.CopyImage(pic)
-        tGraphic = tGfx.ResizeImage(tGraphic, 350, 350, True)
+        Using tCopy As Bitmap = tGfx.CopyImage(pic)
+            tGraphic = tGfx.ResizeImage(tCopy, 350, 350, True)
+        End Using
         Try
             frmPic = New HundredMilesSoftware.UltraID3Lib.ID3v23PictureFrame(tGraphic, HundredMilesSoftware.UltraID3Lib.PictureTypes.CoverFront, HundredMilesSoftware.UltraID3Lib.PictureTypes.CoverFront.ToString(), HundredMilesSoftware.UltraID3Lib.TextEncodingTypes.ISO_8859_1)
             ' If the picture frame fails, the error is logged and the tag is still written without

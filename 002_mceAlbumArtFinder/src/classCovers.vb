@@ -254,24 +254,24 @@ Public Class classCovers
 
         Dim oFile As New baseClass.baseFileFunctions
 
-        ' A missing file returns False and leaves every box untouched.
+        ' A missing file, or one that is no picture, returns False and records nothing.
         If oFile.baseDoesFileExist(sPictureString) = False Then Return False
 
         ' A count of 0 loads box 1, 1 loads box 2 and 2 loads box 3. With all three filled nothing
         ' is loaded and False is returned.
         Select Case BoxsPopulated()
             Case 0
-                AddImageTo1(sPictureString, "")
+                If AddImageTo1(sPictureString, "") = False Or frmMain.PictureBox1.Image Is Nothing Then Return False
                 ' Must follow AddImageTo1, which sets tBoxURL1 from its own fromWhere argument
                 ' ("").
                 tBoxURL1 = sFromWhere
                 tBoxSource1 = sPictureString
             Case 1
-                AddImageTo2(sPictureString, "")
+                If AddImageTo2(sPictureString, "") = False Then Return False
                 tBoxURL2 = sFromWhere
                 tBoxSource2 = sPictureString
             Case 2
-                AddImageTo3(sPictureString, "")
+                If AddImageTo3(sPictureString, "") = False Then Return False
                 tBoxURL3 = sFromWhere
                 tBoxSource3 = sPictureString
             Case Else
@@ -310,16 +310,16 @@ Public Class classCovers
     End Function
 
     ''' <summary>
-    ''' Counts boxes whose PictureBox holds an image, not the tBoxIsPopulated flags. The count picks
-    ''' the next box, so boxes are treated as filling in order 1, 2, 3.
+    ''' Counts the boxes whose PictureBox holds an image, not the tBoxIsPopulated flags, from box 1
+    ''' up to the first empty one. The count picks the next box, so that is the first empty box.
     ''' </summary>
     Private Function BoxsPopulated() As Single
 
         Dim iCount As Single = 0
 
         If frmMain.PictureBox1.Image IsNot Nothing Then iCount += 1
-        If frmMain.PictureBox2.Image IsNot Nothing Then iCount += 1
-        If frmMain.PictureBox3.Image IsNot Nothing Then iCount += 1
+        If frmMain.PictureBox2.Image IsNot Nothing And iCount = 1 Then iCount += 1
+        If frmMain.PictureBox3.Image IsNot Nothing And iCount = 2 Then iCount += 1
         Return iCount
 
     End Function
@@ -535,16 +535,15 @@ Public Class classCovers
     End Sub
 
     Public Sub MoveCoverRight()
+        ' MoveToCover sets tSelectedBox only when the box it moves to holds an image.
         If tSelectedBox < 3 Then
-            tSelectedBox += 1
-            MoveToCover(CInt(tSelectedBox))
+            MoveToCover(CInt(tSelectedBox + 1))
         Else
         End If
     End Sub
     Sub MoveCoverLeft()
         If tSelectedBox > 1 Then
-            tSelectedBox -= 1
-            MoveToCover(CInt(tSelectedBox))
+            MoveToCover(CInt(tSelectedBox - 1))
         Else
         End If
     End Sub

@@ -455,11 +455,11 @@ Public Class frmMain
             If fo.baseDoesFileExist(sTo & sNewFilename) = False Then
                 Try
 
-                    My.Computer.FileSystem.RenameFile(sTo & sNewFilename, sNewFilename)
+                    My.Computer.FileSystem.MoveFile(sCurrentImageLocation, sTo & sNewFilename)
                     mo.mWait(0.5)
 
                 Catch ex As Exception
-                    LogError("Step12_SaveConfirmedCover whilst renaming file " & ID3 & " to " & sNewFilename, 0, ex.Message)
+                    LogError("Step12_SaveConfirmedCover whilst moving file " & sCurrentImageLocation & " to " & sTo & sNewFilename, 0, ex.Message)
                 End Try
             End If
         End If
@@ -719,7 +719,11 @@ Public Class frmMain
                 Else
                     ' Tab also caches the cover under the album name, so later tracks of this
                     ' album find it as a Database cover.
-                    Step11_SaveSelectedCoverToMP3()
+                    If _AV.FolderJpgs = False Then
+                        Step11_SaveSelectedCoverToMP3()
+                    Else
+                        Step15_CopyFolderJPG()
+                    End If
                     Step12_SaveConfirmedCover(mDatabase(CurrentRecord).AlbumName)
                     bDoWholeAlbum = True
                     cmdGetFileList.Text = "ENT"

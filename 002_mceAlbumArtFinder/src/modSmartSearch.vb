@@ -60,13 +60,12 @@ Module modSmartSearch
 
         'Add the little words that occur several times
         For i = 1 To UBound(aWords)
-            If aWords(i).iOccur > 0 Then
+            If aWords(i).iOccur > 1 Then
                 sLongString &= aWords(i).sWord & " "
             End If
         Next
 
         ' Do I have 2 words? If not, add some single occurence words
-        sLongString = ""
         If so.CountWords(sLongString) < 2 Then
             For i = 1 To UBound(aWords)
                 sLongString &= aWords(i).sWord & " "
@@ -163,13 +162,23 @@ Module modSmartSearch
             sString = Replace(sString, "%", " ")
             sString = Replace(sString, ".", " ")
             sString = Replace(sString, ":", " ")
+            sString = Replace(sString, "/", " ")
+            sString = Replace(sString, "\", " ")
+            sString = Replace(sString, "?", " ")
+            sString = Replace(sString, "*", " ")
+            sString = Replace(sString, """", " ")
+            sString = Replace(sString, "<", " ")
+            sString = Replace(sString, ">", " ")
+            sString = Replace(sString, "|", " ")
             sString = Replace(sString, "+", "_")
             sString = Replace(sString, " ", "_")
             sString = Replace(sString, "  ", "_")
             sString = Replace(sString, "-", "_")
             ' Spaces turned into "_" earlier can pair up, e.g. "Back In Black: Live" becomes
-            ' "Back_In_Black__Live" and then "Back_In_Black_Live".
-            sString = Replace(sString, "__", "_")
+            ' "Back_In_Black__Live" and then "Back_In_Black_Live", and "AC/DC - Live" "AC_DC_Live".
+            Do While sString.IndexOf("__") >= 0
+                sString = sString.Replace("__", "_")
+            Loop
 
             Do While sString.IndexOf(Space(2)) >= 0
                 sString = sString.Replace(Space(2), Space(1))

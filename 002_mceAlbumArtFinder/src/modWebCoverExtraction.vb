@@ -168,7 +168,7 @@ Module modWebCoverExtraction
                 ' href=" through "/front". For example, href="/show/12/abc/front" gives
                 ' /show/12/abc/front. Anything before /show/ is dropped and the host is put back
                 ' in front.
-                For iPos = iFound To iFound - 150 Step -1
+                For iPos = iFound To Math.Max(1, iFound - 150) Step -1
                     If Mid(sHTML, iPos, 5) = "href=" And (iFound - iPos) < 150 Then
                         sURL = Mid(sHTML, iPos + 6, iFound - iPos)
                         iFound = InStr(sURL, "/show/")
@@ -197,7 +197,7 @@ Module modWebCoverExtraction
         ' result is empty.
         iFound = InStr(iNext, sHTML, "buy_now.gif") - 50
         If iFound > 0 Then
-            For iPos = iFound To iFound - 250 Step -1
+            For iPos = iFound To Math.Max(1, iFound - 250) Step -1
                 If Mid(sHTML, iPos, 4) = "src=" And (iFound - iPos) < 250 Then
                     iFound = InStr(iPos, sHTML, ".jpg")
                     If iFound = 0 Then
@@ -265,7 +265,7 @@ ErrorHandler:
                 ' four.
                 iFound = InStr(iNext, sHTML, ".jpg")
                 iFoundJpeg = InStr(iNext, sHTML, ".jpeg")
-                If iFoundJpeg < iFound And iFoundJpeg > 0 Then
+                If iFoundJpeg > 0 And (iFoundJpeg < iFound Or iFound = 0) Then
                     iFound = iFoundJpeg
                     iFoundJpeg = 999
                 End If
@@ -273,19 +273,19 @@ ErrorHandler:
                 ' The link starts at the nearest "http:" within 139 characters before the
                 ' extension. For example, "http:" at 10 and ".jpg" at 22 gives a 16-character link
                 ' ending in ".jpg".
-                For iPos = iFound To iFound - 140 Step -1
+                For iPos = iFound To Math.Max(1, iFound - 140) Step -1
                     If Mid(sHTML, iPos, 5) = "http:" And (iFound - iPos) < 140 Then
                         If iFoundJpeg = 999 Then
                             sURL = Mid(sHTML, iPos, iFound - iPos + 5)
                         Else
                             sURL = Mid(sHTML, iPos, iFound - iPos + 4)
                         End If
-                        ' iSkipLinks counts down once per link found, so 0 returns the first link
-                        ' and 1 the second.
+                        ' iSkipLinks counts down once per link found without the "%%%%%" marker,
+                        ' so 0 returns the first such link and 1 the second.
                         If InStr(sURL, "%%%%%") = 0 And iSkipLinks = 0 Then
                             Return sURL
                         End If
-                        iSkipLinks = iSkipLinks - 1
+                        If InStr(sURL, "%%%%%") = 0 Then iSkipLinks = iSkipLinks - 1
                         Exit For
                     End If
                 Next
@@ -468,7 +468,7 @@ ErrorHandler:
             UpdateStatus("Obtaining data from google...")
             If sSearch = "" Then
                 If mDatabase(iRecordCount).AlbumName = "" And mDatabase(iRecordCount).ArtistName = "" Then
-                    GooglePicHTML = COVERFIND_google(iRecordCount, baseID3.CleanNameForSearch(mDatabase(iRecordCount).SongFilename), 1)
+                    GooglePicHTML = COVERFIND_google(iRecordCount, baseID3.CleanNameForSearch(mDatabase(iRecordCount).SongFilename), lCount)
                 ElseIf mDatabase(iRecordCount).ArtistName = "" Then
                     GooglePicHTML = COVERFIND_google(iRecordCount, baseID3.CleanNameForSearch(mDatabase(iRecordCount).AlbumName), lCount)
                 ElseIf Len(baseID3.CleanNameForSearch(mDatabase(iRecordCount).AlbumName)) > 10 Then
@@ -564,7 +564,7 @@ ErrorHandler:
             If lStartOfLocation > 0 Then
                 ' A .jpg with no "http:" in the 139 characters before it is passed over without
                 ' using up a skip.
-                For iPos = lStartOfLocation To lStartOfLocation - 140 Step -1
+                For iPos = lStartOfLocation To Math.Max(1, lStartOfLocation - 140) Step -1
                     If (Mid(sHTML, iPos, 5) = "http:") And ((lStartOfLocation - iPos) < 140) Then
                         sOutString = Mid(sHTML, iPos, lStartOfLocation - iPos + 4)
                         If iSkipLinks = 0 Then Return sOutString

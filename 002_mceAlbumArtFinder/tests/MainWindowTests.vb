@@ -10,6 +10,7 @@ Public Class MainWindowTests
         bHaltNet = False
         bSkip = False
         iAutomationLevel = 1
+        MainForm.CurrentRecord = 0
         sAlbumFolder = NewFolder()
     End Sub
 
@@ -36,6 +37,8 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub ThreeCoversFillTheBoxesAndAFourthIsRefused()
+        File.WriteAllText(Path.Combine(sAlbumFolder, "bad.jpg"), "no picture")
+        Assert.False(bCover.LoadImageToNextFreeBox(sAlbumFolder & "\bad.jpg", "Folder"))
         LoadCovers("a.jpg", "b.jpg", "c.jpg")
         Assert.NotNull(MainForm.PictureBox1.Image)
         Assert.NotNull(MainForm.PictureBox2.Image)
@@ -46,6 +49,13 @@ Public Class MainWindowTests
         bCover.SelectedBox = 3
         Assert.Equal(sAlbumFolder & "\c.jpg", bCover.SelectedImageSource())
         Assert.Equal("Folder", bCover.SelectedImageURL())
+
+        ' A cover loaded after box 1 is cleared goes into box 1.
+        bCover.ClearBox1()
+        Assert.True(bCover.LoadImageToNextFreeBox(sAlbumFolder & "\d.jpg", "Folder"))
+        Assert.Equal(sAlbumFolder & "\d.jpg", bCover.SelectedImageSource())
+        bCover.SelectedBox = 3
+        Assert.Equal(sAlbumFolder & "\c.jpg", bCover.SelectedImageSource())
     End Sub
 
     <Fact>
@@ -54,6 +64,8 @@ Public Class MainWindowTests
         PressKey(Keys.Right)
         Assert.Equal(2, bCover.SelectedBox)
         Assert.True(MainForm.PictureBox2.Width > MainForm.PictureBox1.Width)
+        PressKey(Keys.Right)
+        Assert.Equal(2, bCover.SelectedBox)
         PressKey(Keys.Left)
         Assert.Equal(1, bCover.SelectedBox)
     End Sub
@@ -61,6 +73,10 @@ Public Class MainWindowTests
     <Fact>
     Public Sub EnterWritesTheSelectedCoverAndEndsTheWait()
         Dim sFile As String = CurrentTrack()
+        ' On an empty box Enter leaves the track as it was.
+        Dim aBefore() As Byte = File.ReadAllBytes(sFile)
+        PressKey(Keys.Enter)
+        Assert.Equal(aBefore, File.ReadAllBytes(sFile))
         LoadCovers("back.jpg")
         PressKey(Keys.Enter)
 
@@ -73,20 +89,24 @@ Public Class MainWindowTests
     <Fact>
     Public Sub TabAlsoCachesTheCoverUnderTheAlbumName()
         CurrentTrack()
+        mDatabase(1).AlbumName = "AC/DC - Live"
         LoadCovers("back.jpg")
         PressKey(Keys.Tab)
-        Assert.True(File.Exists(sProgramFolder & "covers\Abbey_Road.jpg"))
+        Assert.True(File.Exists(sProgramFolder & "covers\AC_DC_Live.jpg"))
     End Sub
 
     <Fact>
-    Public Sub InFolderJpgModeEnterCopiesTheCoverAsFolderJpgOnly()
+    Public Sub InFolderJpgModeEnterAndTabCopyTheCoverAsFolderJpgOnly()
         Dim sFile As String = CurrentTrack()
         Dim aBefore() As Byte = File.ReadAllBytes(sFile)
         LoadCovers("back.jpg")
         _AV.FolderJpgs = True
-        PressKey(Keys.Enter)
-        Assert.Equal(File.ReadAllBytes(Path.Combine(sAlbumFolder, "back.jpg")), File.ReadAllBytes(Path.Combine(sAlbumFolder, "folder.jpg")))
-        Assert.Equal(aBefore, File.ReadAllBytes(sFile))
+        For Each kKey As Keys In {Keys.Enter, Keys.Tab}
+            File.Delete(Path.Combine(sAlbumFolder, "folder.jpg"))
+            PressKey(kKey)
+            Assert.Equal(File.ReadAllBytes(Path.Combine(sAlbumFolder, "back.jpg")), File.ReadAllBytes(Path.Combine(sAlbumFolder, "folder.jpg")))
+            Assert.Equal(aBefore, File.ReadAllBytes(sFile))
+        Next
     End Sub
 
     <Fact>

@@ -39,6 +39,7 @@ Friend Module TestFiles
         tFile.Tag.Album = sAlbum
         tFile.Tag.Performers = {"The Beatles"}
         tFile.Tag.Title = "Something"
+        tFile.Tag.Year = 1969
         tFile.Save()
         Return sFile
     End Function

@@ -37,6 +37,10 @@ Public Class WebAndSettingsTests
             Assert.False(wGet.GetWebPage(sHost & "missing.jpg", 2, 5, Path.Combine(NewFolder(), "x.jpg")))
         End Using
         Assert.False(wGet.GetWebPage("", 2, 5, sFile))
+
+        ' On a page, a .jpg with no "http:" before it is passed over, near the start as elsewhere.
+        Dim mFind As Reflection.MethodInfo = GetType(modWebCoverExtraction).GetMethod("baseJPGfromHTML", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic)
+        Assert.Equal("http://a/b.jpg", mFind.Invoke(Nothing, {"<img src=x.jpg> http://a/b.jpg", 0}))
     End Sub
 
     <Fact>
