@@ -13,7 +13,6 @@ Public Class IDExtractionTests
         Assert.Equal("Abbey Road", xTrack.AlbumName)
         Assert.Equal("The Beatles", xTrack.ArtistName)
         Assert.Equal("Something", xTrack.SongTitle)
-        Assert.Equal(1969UI, TagLib.File.Create(sFile).GetTag(TagLib.TagTypes.Id3v2).Year)
         Assert.Equal(New Size(350, 175), CType(xTrack.AlbumArt, Bitmap).Size)
     End Sub
 

@@ -39,7 +39,6 @@ Friend Module TestFiles
         tFile.Tag.Album = sAlbum
         tFile.Tag.Performers = {"The Beatles"}
         tFile.Tag.Title = "Something"
-        tFile.Tag.Year = 1969
         tFile.Save()
         Return sFile
     End Function
