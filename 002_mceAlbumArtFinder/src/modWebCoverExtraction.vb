@@ -282,10 +282,10 @@ ErrorHandler:
                         End If
                         ' iSkipLinks counts down once per link found without the "%%%%%" marker,
                         ' so 0 returns the first such link and 1 the second.
-                        If InStr(sURL, "%%%%%") = 0 And iSkipLinks = 0 Then
-                            Return sURL
+                        If InStr(sURL, "%%%%%") = 0 Then
+                            If iSkipLinks = 0 Then Return sURL
+                            iSkipLinks = iSkipLinks - 1
                         End If
-                        If InStr(sURL, "%%%%%") = 0 Then iSkipLinks = iSkipLinks - 1
                         Exit For
                     End If
                 Next
