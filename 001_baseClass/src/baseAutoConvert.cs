@@ -13,7 +13,6 @@ public class baseAutoConvert
 
     public bool AddFile(string sFilename)
     {
-        bool funcResult = default;
         string sProg = "";
 
         // The 32-bit install path is tried before the 64-bit one, so if both exist the first is
@@ -29,13 +28,12 @@ public class baseAutoConvert
         else
         {
             // Without the converter the user is told and nothing is started.
-            _ = Microsoft.VisualBasic.Interaction.MsgBox("NCH Swift Sound Switch needs to be installed", MsgBoxStyle.OkOnly);
+            Interaction.MsgBox("NCH Swift Sound Switch needs to be installed", MsgBoxStyle.OkOnly);
             return false;
         }
         // The filename is wrapped in quotes so a path with spaces arrives as one argument.
         fo.RunAndWait(sProg, "\"" + sFilename + "\"");
-        funcResult = true;
 
-        return funcResult;
+        return true;
     }
 }

@@ -1,8 +1,6 @@
 using System;
 using System.Diagnostics;
 using System.IO;
-using Microsoft.VisualBasic;
-using Microsoft.VisualBasic.CompilerServices;
 using static baseClass.My.MyProject;
 
 namespace baseClass;
@@ -16,20 +14,14 @@ public class baseFileFunctions
     /// </summary>
     public long GetFileSize(string sFilename)
     {
-        long size;
-
         try
         {
             FileInfo info = new FileInfo(sFilename);
-            size = info.Length;
-            return size;
+            return info.Length;
         }
-        catch (Exception ex)
+        catch (Exception)
         {
-            ProjectData.SetProjectError(ex);
-            var size2 = 0L;
-            ProjectData.ClearProjectError();
-            return size2;
+            return 0L;
         }
     }
 
@@ -39,20 +31,16 @@ public class baseFileFunctions
 
         try
         {
-            functionReturnValue = true;
-
             // Gets rid of an error
             // if a null value is passed
             if (sFilename == "" | sFilename is null)
             {
-                functionReturnValue = false;
                 return false;
 
             }
 
             if (!File.Exists(sFilename))
             {
-                functionReturnValue = false;
                 return false;
             }
 
@@ -60,13 +48,9 @@ public class baseFileFunctions
         }
 
 
-        catch (Exception ex)
+        catch (Exception)
         {
-            ProjectData.SetProjectError(ex);
             functionReturnValue = false;
-
-
-            ProjectData.ClearProjectError();
         }
 
 
@@ -82,23 +66,17 @@ public class baseFileFunctions
 
         try
         {
-            string fileToDelete = sFilename;
-
-            if (File.Exists(fileToDelete))
+            if (File.Exists(sFilename))
             {
-                File.Delete(fileToDelete);
+                File.Delete(sFilename);
             }
 
             functionReturnValue = true;
         }
 
-        catch (Exception ex)
+        catch (Exception)
         {
-            ProjectData.SetProjectError(ex);
             functionReturnValue = false;
-
-
-            ProjectData.ClearProjectError();
         }
         return functionReturnValue;
     }
@@ -143,13 +121,9 @@ public class baseFileFunctions
             functionReturnValue = true;
         }
 
-        catch (Exception ex)
+        catch (Exception)
         {
-            ProjectData.SetProjectError(ex);
             functionReturnValue = false;
-
-
-            ProjectData.ClearProjectError();
         }
         return functionReturnValue;
     }

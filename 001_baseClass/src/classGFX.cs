@@ -31,11 +31,10 @@ public class classGFX
                 // The side that overflows the box more is scaled to fit first. Example: 800x400
                 // into 200x200 gives a ratio of 4 against 2, so the width becomes 200 and the
                 // height 100.
-                if ((double)imgToResize.Width / (double)nWidth > (double)imgToResize.Height / (double)nHeight)
+                if ((double)imgToResize.Width / nWidth > (double)imgToResize.Height / nHeight)
                 {
-                    double widthValue2 = imgToResize.Width;
                     newWidth = nWidth;
-                    newHeight = Conversions.ToInteger(imgToResize.Height * (nWidth / widthValue2));
+                    newHeight = Conversions.ToInteger(imgToResize.Height * (nWidth / (double)imgToResize.Width));
                     // A rounding overshoot is pulled back so the result never exceeds the
                     // requested box.
                     if (newHeight > nHeight)
@@ -46,9 +45,8 @@ public class classGFX
                 }
                 else
                 {
-                    double widthValue3 = imgToResize.Height;
                     newHeight = nHeight;
-                    newWidth = Conversions.ToInteger(imgToResize.Width * (nHeight / widthValue3));
+                    newWidth = Conversions.ToInteger(imgToResize.Width * (nHeight / (double)imgToResize.Height));
                     if (newWidth > nWidth)
                     {
                         newHeight = (int)Math.Round(newHeight * (nWidth / (double)newWidth));
@@ -59,7 +57,7 @@ public class classGFX
             catch (Exception)
             {
                 // After this message the requested size is used unchanged and drawing continues.
-                _ = Microsoft.VisualBasic.Interaction.MsgBox("Sorry, that was not an image we could process.", MsgBoxStyle.OkOnly);
+                Interaction.MsgBox("Sorry, that was not an image we could process.", MsgBoxStyle.OkOnly);
             }
         }
 
@@ -77,7 +75,7 @@ public class classGFX
         }
         catch (Exception)
         {
-            _ = Microsoft.VisualBasic.Interaction.MsgBox("Sorry, there was a problem managing the image.");
+            Interaction.MsgBox("Sorry, there was a problem managing the image.");
 
             if (bmpNewImage != null)
             {
