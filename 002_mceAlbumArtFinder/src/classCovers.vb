@@ -358,8 +358,7 @@ Public Class classCovers
 
         ' Returns the box's own Image cast to Bitmap, or Nothing when empty. A non-Bitmap image
         ' makes the cast throw.
-        Dim i As Image = frmMain.PictureBox1.Image
-        Return CType(i, Bitmap)
+        Return CType(frmMain.PictureBox1.Image, Bitmap)
 
     End Function
     Public Function ReturnACopyOfImage2() As Bitmap
@@ -421,11 +420,11 @@ Public Class classCovers
 
     Sub MoveToCover(ByVal toCover As Integer)
 
-        Dim _height1 As Double
-        Dim _top1 As Double
-        Dim _width1 As Double
-        Dim _width2 As Double
-        Dim _zoom1 As Double
+        Dim _left As Double
+        Dim _top As Double
+        Dim _width As Double
+        Dim _height As Double
+        Dim _zoom As Double
 
         Dim coverSpacing As Integer = 25
 
@@ -435,34 +434,34 @@ Public Class classCovers
             ' box 1 selected is 280*1.6=448 wide, 260*1.6=416 high, top 165-75=90. Box 2 then sits
             ' at left 100+448+30=578 and box 3 at 578+280+30=888.
             If .Width > 1280 Then
-                _height1 = 100
-                _top1 = 155
-                _width1 = 280
-                _width2 = 260
-                _zoom1 = 1.6
+                _left = 100
+                _top = 155
+                _width = 280
+                _height = 260
+                _zoom = 1.6
                 coverSpacing = 35
             ElseIf .Width > 1024 Then
-                _height1 = 100
-                _top1 = 165
-                _width1 = 280
-                _width2 = 260
-                _zoom1 = 1.6
+                _left = 100
+                _top = 165
+                _width = 280
+                _height = 260
+                _zoom = 1.6
                 coverSpacing = 30
             ElseIf .Width > 800 Then
-                _height1 = 80
-                _top1 = 175
-                _width1 = 220
-                _width2 = 220
-                _zoom1 = 1.5
+                _left = 80
+                _top = 175
+                _width = 220
+                _height = 220
+                _zoom = 1.5
                 coverSpacing = 25
             Else
-                _height1 = 80
-                _top1 = 175
+                _left = 80
+                _top = 175
                 ' At the narrowest layout the enlarged width is 175*1.5=262.5, which becomes 262
                 ' when assigned to the Integer Width.
-                _width1 = 175
-                _width2 = 170
-                _zoom1 = 1.5
+                _width = 175
+                _height = 170
+                _zoom = 1.5
                 coverSpacing = 20
             End If
             ' _MAXBOXS is 3, so any target of 4 or more is ignored.
@@ -476,21 +475,20 @@ Public Class classCovers
 
                 Case 1, 0
 
-                    .PictureBox1.Top = _top1 - 75
-                    ' _height1 serves as the left margin and _width2 as each box's height.
-                    .PictureBox1.Left = _height1
-                    .PictureBox1.Height = _width2 * _zoom1
-                    .PictureBox1.Width = _width1 * _zoom1
+                    .PictureBox1.Top = _top - 75
+                    .PictureBox1.Left = _left
+                    .PictureBox1.Height = _height * _zoom
+                    .PictureBox1.Width = _width * _zoom
 
-                    .PictureBox2.Top = _top1
-                    .PictureBox2.Left = _height1 + .PictureBox1.Width + coverSpacing
-                    .PictureBox2.Height = _width2
-                    .PictureBox2.Width = _width1
+                    .PictureBox2.Top = _top
+                    .PictureBox2.Left = _left + .PictureBox1.Width + coverSpacing
+                    .PictureBox2.Height = _height
+                    .PictureBox2.Width = _width
 
-                    .PictureBox3.Top = _top1
-                    .PictureBox3.Left = _height1 + .PictureBox1.Width + coverSpacing + .PictureBox2.Width + coverSpacing
-                    .PictureBox3.Height = _width2
-                    .PictureBox3.Width = _width1
+                    .PictureBox3.Top = _top
+                    .PictureBox3.Left = _left + .PictureBox1.Width + coverSpacing + .PictureBox2.Width + coverSpacing
+                    .PictureBox3.Height = _height
+                    .PictureBox3.Width = _width
 
                     tSelectedBox = 1
 
@@ -499,36 +497,36 @@ Public Class classCovers
                     ' Selecting an empty box leaves both layout and tSelectedBox unchanged.
                     If .PictureBox2.Image Is Nothing Then Exit Sub
 
-                    .PictureBox1.Top = _top1
-                    .PictureBox1.Height = _width2
-                    .PictureBox1.Width = _width1
+                    .PictureBox1.Top = _top
+                    .PictureBox1.Height = _height
+                    .PictureBox1.Width = _width
 
-                    .PictureBox2.Top = _top1 - 75
-                    .PictureBox2.Left = _height1 + .PictureBox1.Width + coverSpacing
-                    .PictureBox2.Height = _width2 * _zoom1
-                    .PictureBox2.Width = _width1 * _zoom1
+                    .PictureBox2.Top = _top - 75
+                    .PictureBox2.Left = _left + .PictureBox1.Width + coverSpacing
+                    .PictureBox2.Height = _height * _zoom
+                    .PictureBox2.Width = _width * _zoom
 
-                    .PictureBox3.Top = _top1
-                    .PictureBox3.Left = _height1 + .PictureBox1.Width + coverSpacing + .PictureBox2.Width + coverSpacing
-                    .PictureBox3.Height = _width2
-                    .PictureBox3.Width = _width1
+                    .PictureBox3.Top = _top
+                    .PictureBox3.Left = _left + .PictureBox1.Width + coverSpacing + .PictureBox2.Width + coverSpacing
+                    .PictureBox3.Height = _height
+                    .PictureBox3.Width = _width
                     tSelectedBox = 2
                 Case 3
                     If .PictureBox3.Image Is Nothing Then Exit Sub
 
-                    .PictureBox1.Top = _top1
-                    .PictureBox1.Height = _width2
-                    .PictureBox1.Width = _width1
+                    .PictureBox1.Top = _top
+                    .PictureBox1.Height = _height
+                    .PictureBox1.Width = _width
 
-                    .PictureBox2.Top = _top1
-                    .PictureBox2.Left = _height1 + .PictureBox1.Width + coverSpacing
-                    .PictureBox2.Height = _width2
-                    .PictureBox2.Width = _width1
+                    .PictureBox2.Top = _top
+                    .PictureBox2.Left = _left + .PictureBox1.Width + coverSpacing
+                    .PictureBox2.Height = _height
+                    .PictureBox2.Width = _width
 
-                    .PictureBox3.Top = _top1 - 75
-                    .PictureBox3.Left = _height1 + .PictureBox1.Width + coverSpacing + .PictureBox2.Width + coverSpacing
-                    .PictureBox3.Height = _width2 * _zoom1
-                    .PictureBox3.Width = _width1 * _zoom1
+                    .PictureBox3.Top = _top - 75
+                    .PictureBox3.Left = _left + .PictureBox1.Width + coverSpacing + .PictureBox2.Width + coverSpacing
+                    .PictureBox3.Height = _height * _zoom
+                    .PictureBox3.Width = _width * _zoom
                     tSelectedBox = 3
             End Select
         End With
@@ -536,7 +534,7 @@ Public Class classCovers
 
     Public Sub MoveCoverRight()
         ' MoveToCover sets tSelectedBox only when the box it moves to holds an image.
-        If tSelectedBox < 3 Then
+        If tSelectedBox < _MAXBOXS Then
             MoveToCover(CInt(tSelectedBox + 1))
         Else
         End If
