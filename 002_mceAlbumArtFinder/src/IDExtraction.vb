@@ -82,17 +82,17 @@ Public Class IDExtraction
             ' Matches on the description text, not the picture type; WriteTags stores
             ' CoverFront.ToString() as the description, so its own covers are found here.
             If tType = HundredMilesSoftware.UltraID3Lib.PictureTypes.CoverFront.ToString() Then
-                iReturn.AlbumArt = baseGFX.CopyImage(DirectCast(eFrame, HundredMilesSoftware.UltraID3Lib.ID3v2PictureFrame).Picture)
+                iReturn.AlbumArt = baseGFX.CopyImage(eFrame.Picture)
                 ' Stops at the first front cover, so an earlier non-cover picture never replaces
                 ' it.
                 Return iReturn
             Else
-                If (DirectCast(eFrame, HundredMilesSoftware.UltraID3Lib.ID3v2PictureFrame).Picture Is Nothing) = True Then
+                If (eFrame.Picture Is Nothing) = True Then
                     eFrame = Nothing
                 Else
                     ' A non-cover picture is kept only until a later picture replaces it, so
                     ' without a front cover the last picture with data wins.
-                    iReturn.AlbumArt = baseGFX.CopyImage(DirectCast(eFrame, HundredMilesSoftware.UltraID3Lib.ID3v2PictureFrame).Picture)
+                    iReturn.AlbumArt = baseGFX.CopyImage(eFrame.Picture)
                 End If
             End If
         Next

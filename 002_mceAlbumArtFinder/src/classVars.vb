@@ -5,16 +5,13 @@ Imports System.Windows.Forms
 ''' not ready to start, no music location.
 ''' </summary>
 Public Class classVars
-    Private tKEYS_HoldKeypress As Boolean
-    ''' <summary>
-    ''' Stored in tKEYS_HoldKeypress despite the different property name.
-    ''' </summary>
+    Private tKEYS_LastKeypress As Boolean
     Public Property _KEYS_LastKeypress() As Boolean
         Get
-            Return tKEYS_HoldKeypress
+            Return tKEYS_LastKeypress
         End Get
         Set(ByVal value As Boolean)
-            tKEYS_HoldKeypress = value
+            tKEYS_LastKeypress = value
         End Set
     End Property
     Private tKEYS_KeyPressed As Keys

@@ -226,7 +226,7 @@ Public Class frmMain
 
             UpdateStatus("Add cover to entire album")
             'Add selected cover to graphic
-            PictureBox1.Image = CType(bCover.LastSelectedCover, Image)
+            PictureBox1.Image = bCover.LastSelectedCover
             mDatabase(CurrentRecord).AlbumArt = go.CopyImage(bCover.LastSelectedCover)
             ' A False result is only logged, and the run moves on to the next track.
             If ID3.WriteTags(mDatabase(CurrentRecord).SongPath & "\" & mDatabase(CurrentRecord).SongFilename, mDatabase(CurrentRecord), bCover.LastSelectedCover) = False Then
@@ -435,7 +435,7 @@ Public Class frmMain
         Dim fo As New baseFileFunctions
         Dim sTo As String = mDatabase(CurrentRecord).SongPath & "\"
         Dim sNewFilename As String = "folder.jpg"
-        Dim ID3 As String = mDatabase(CurrentRecord).SongFilename
+        Dim sSongFilename As String = mDatabase(CurrentRecord).SongFilename
         Dim sCurrentImageLocation As String
 
         sCurrentImageLocation = bCover.SelectedImageSource
@@ -448,7 +448,7 @@ Public Class frmMain
                 My.Computer.FileSystem.CopyFile(sCurrentImageLocation, sTo & sNewFilename)
                 mo.mWait(0.5)
             Catch ex As Exception
-                LogError("Step12_SaveConfirmedCover whilst copying file " & ID3 & " to " & sTo & sNewFilename, 0, ex.Message)
+                LogError("Step12_SaveConfirmedCover whilst copying file " & sSongFilename & " to " & sTo & sNewFilename, 0, ex.Message)
             End Try
 
 
@@ -469,17 +469,12 @@ Public Class frmMain
         Dim fo As New baseFileFunctions
         Dim i2 As Integer = 0
         Dim ID3 As IDExtraction
-        Dim i As Integer
         Dim sAlbum As String = ""
-        Dim iKey As Integer
-        Dim iMessageBox As Integer
         Dim iBox As Integer = 0
-        Dim iBoxNumber() As Integer
         Dim sCoverSource As String = ""
         Dim sCoverCurrent As String = ""
         Dim sCover1 As Object = ""
         Dim sCover2 As Object = ""
-        Dim xyz As Integer = 0
 
 
 
@@ -576,7 +571,7 @@ Public Class frmMain
                     ' bSkip is toggled by K or 7. While it is set, the remaining tracks of this
                     ' album get no tags and no folder.jpg.
                     If bSkip = False Then
-                        PictureBox1.Image = CType(bCover.LastSelectedCover, Image)
+                        PictureBox1.Image = bCover.LastSelectedCover
 
                         If _AV.FolderJpgs = False Then
                             Step10_AddPreviousCoverToMp3()
@@ -770,11 +765,11 @@ Public Class frmMain
                 ' Halts online search, then fills all three boxes with generated text covers in
                 ' styles 0, 1 and 2.
                 bHaltNet = True
-                PictureBox1.Image = CType(go.AddTextToImageFile2(sProgramFolder & "AddOns\", 0, mDatabase(CurrentRecord).SongTitle, mDatabase(CurrentRecord).AlbumName, mDatabase(CurrentRecord).ArtistName), Image)
+                PictureBox1.Image = go.AddTextToImageFile2(sProgramFolder & "AddOns\", 0, mDatabase(CurrentRecord).SongTitle, mDatabase(CurrentRecord).AlbumName, mDatabase(CurrentRecord).ArtistName)
                 Application.DoEvents()
-                PictureBox2.Image = CType(go.AddTextToImageFile2(sProgramFolder & "AddOns\", 1, mDatabase(CurrentRecord).SongTitle, mDatabase(CurrentRecord).AlbumName, mDatabase(CurrentRecord).ArtistName), Image)
+                PictureBox2.Image = go.AddTextToImageFile2(sProgramFolder & "AddOns\", 1, mDatabase(CurrentRecord).SongTitle, mDatabase(CurrentRecord).AlbumName, mDatabase(CurrentRecord).ArtistName)
                 Application.DoEvents()
-                PictureBox3.Image = CType(go.AddTextToImageFile2(sProgramFolder & "AddOns\", 2, mDatabase(CurrentRecord).SongTitle, mDatabase(CurrentRecord).AlbumName, mDatabase(CurrentRecord).ArtistName), Image)
+                PictureBox3.Image = go.AddTextToImageFile2(sProgramFolder & "AddOns\", 2, mDatabase(CurrentRecord).SongTitle, mDatabase(CurrentRecord).AlbumName, mDatabase(CurrentRecord).ArtistName)
                 Application.DoEvents()
 
             Case Keys.S, Keys.MediaStop

@@ -425,12 +425,10 @@ ErrorHandler:
     ''' "my_song-live.mp3" gives "my song live mp3".
     ''' </summary>
     Private Function RemoveCrap(ByVal sString As String) As String
-        Dim sOutString As String
         sString = Replace(sString, "_", " ")
         sString = Replace(sString, "-", " ")
         sString = Replace(sString, ".", " ")
-        sOutString = sString
-        RemoveCrap = sOutString
+        Return sString
     End Function
 
     Public Sub ADDallcdcover(ByVal sSeach As String, ByVal iRecordCount As Integer)
@@ -448,7 +446,7 @@ ErrorHandler:
             UpdateStatus(frmMain.lblStatus.Text & ".")
             URL = COVERFIND_allcdcovers(iRecordCount, iHttpResults, sSeach)
             iHttpResults = iHttpResults + 1
-        Loop Until wGet.GetWebPage(URL, 2, 5, sFilename) Or iHttpResults = 1 Or bHaltNet
+        Loop Until wGet.GetWebPage(URL, 2, 5, sFilename) Or iHttpResults = MAX_ALLCDRETRY Or bHaltNet
         mo.mWait(0.25)
         bCover.LoadImageToNextFreeBox(sFilename, "allcdcovers.jpg")
 
@@ -483,7 +481,7 @@ ErrorHandler:
                 GooglePicHTML = COVERFIND_google(iRecordCount, sSearch, lCount, sSearch)
             End If
             lCount = lCount + 1
-        Loop Until wGet.GetWebPage(GooglePicHTML, 1, 5, sFilename) Or lCount = 3 Or bHaltNet
+        Loop Until wGet.GetWebPage(GooglePicHTML, 1, 5, sFilename) Or lCount = MAX_ILINKSKIP Or bHaltNet
         mo.mWait(0.25)
         bCover.LoadImageToNextFreeBox(sFilename, "google.jpg")
     End Sub
@@ -503,7 +501,7 @@ ErrorHandler:
             UpdateStatus(frmMain.lblStatus.Text & ".")
             URL = COVERFIND_amazon(iRecordCount, iHttpResults, sSearch)
             iHttpResults = iHttpResults + 1
-        Loop Until wGet.GetWebPage(URL, 2, 6, sFilename) Or iHttpResults = 1 Or bHaltNet
+        Loop Until wGet.GetWebPage(URL, 2, 6, sFilename) Or iHttpResults = MAX_AMAZONRETRY Or bHaltNet
 
         mo.mWait(0.25)
         bCover.LoadImageToNextFreeBox(sFilename, "amazon.jpg")
