@@ -157,10 +157,11 @@ Public Class classCovers
 
 
             ' Load can finish without an image. The box is then marked unpopulated and its URL
-            ' cleared, but the source path is kept.
+            ' cleared, but the source path is kept, and False is returned.
             If frmMain.PictureBox1.Image Is Nothing Then
                 tBoxURL1 = ""
                 tBoxIsPopulated1 = False
+                Return False
             End If
 
         Catch ex As Exception
@@ -261,7 +262,7 @@ Public Class classCovers
         ' is loaded and False is returned.
         Select Case BoxsPopulated()
             Case 0
-                If AddImageTo1(sPictureString, "") = False Or frmMain.PictureBox1.Image Is Nothing Then Return False
+                If AddImageTo1(sPictureString, "") = False Then Return False
                 ' Must follow AddImageTo1, which sets tBoxURL1 from its own fromWhere argument
                 ' ("").
                 tBoxURL1 = sFromWhere
